@@ -41,6 +41,7 @@ Partial Class Form1
         Me.btWordSaveFileDialog2 = New System.Windows.Forms.Button()
         Me.btWordSaveFileDialog1 = New System.Windows.Forms.Button()
         Me.btWordSaveFileDialog = New System.Windows.Forms.Button()
+        Me.llbVersionInfo = New System.Windows.Forms.LinkLabel()
         Me.gbxConvert.SuspendLayout()
         Me.gbxSelection.SuspendLayout()
         Me.SuspendLayout()
@@ -201,11 +202,22 @@ Partial Class Form1
         Me.btWordSaveFileDialog.Text = "閉じる"
         Me.btWordSaveFileDialog.UseVisualStyleBackColor = True
         '
+        'llbVersionInfo
+        '
+        Me.llbVersionInfo.AutoSize = True
+        Me.llbVersionInfo.Location = New System.Drawing.Point(226, 112)
+        Me.llbVersionInfo.Name = "llbVersionInfo"
+        Me.llbVersionInfo.Size = New System.Drawing.Size(55, 18)
+        Me.llbVersionInfo.TabIndex = 13
+        Me.llbVersionInfo.TabStop = True
+        Me.llbVersionInfo.Text = "バージョン"
+        '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 18.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(309, 196)
+        Me.Controls.Add(Me.llbVersionInfo)
         Me.Controls.Add(Me.btWordSaveFileDialog)
         Me.Controls.Add(Me.btWordSaveFileDialog1)
         Me.Controls.Add(Me.btWordSaveFileDialog2)
@@ -231,6 +243,7 @@ Partial Class Form1
         Me.gbxSelection.ResumeLayout(False)
         Me.gbxSelection.PerformLayout()
         Me.ResumeLayout(False)
+        Me.PerformLayout()
 
     End Sub
     Friend WithEvents btMojikyoNumToChar As System.Windows.Forms.Button
@@ -251,5 +264,6 @@ Partial Class Form1
     Friend WithEvents btWordSaveFileDialog2 As System.Windows.Forms.Button
     Friend WithEvents btWordSaveFileDialog1 As System.Windows.Forms.Button
     Friend WithEvents btWordSaveFileDialog As System.Windows.Forms.Button
+    Friend WithEvents llbVersionInfo As System.Windows.Forms.LinkLabel
 
 End Class

@@ -280,7 +280,7 @@ Public Class Form1
         End Try
     End Sub
 
-    Private Sub llbVersionInfo_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub llbVersionInfo_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles llbVersionInfo.LinkClicked
         'VersionInfoForm
         Try
             frmVersion.Show()
@@ -325,6 +325,9 @@ Public Class Form1
             Dim strFontName, strFontNum As String
             Dim intIndex As Integer
             Dim strMojiChar As String
+            ' The search runs once from the document's start to its end (wdFindStop): a notation
+            ' written back unchanged is not found again.
+            wdApp.Selection.HomeKey(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdStory)
             With wdApp.Selection.Find 'Find オブジェクトの用意
                 .ClearFormatting()                              '検索パラメータのリセット
                 ' In a non-wildcard Find, ^# matches any single digit, so this finds "&M", six
@@ -332,7 +335,7 @@ Public Class Form1
                 ' digits.
                 .Text = "&M^#^#^#^#^#^#;"                           '検索文字列の指定:文字列置換ならば該当の文字列を指定
                 .Forward = True
-                .Wrap = Microsoft.Office.Interop.Word.WdFindWrap.wdFindContinue
+                .Wrap = Microsoft.Office.Interop.Word.WdFindWrap.wdFindStop
                 .Format = False
                 .MatchCase = False
                 .MatchWholeWord = False                         'ワイルドカードで検索するには,　[wdFindStop]にすること
