@@ -36,7 +36,7 @@ Friend Class DocumentFile
     End Sub
 
     ' .txt: the text, one line a paragraph; any other name: a .docx package, one run per stretch of
-    ' equal fonts (rFonts ascii and hAnsi = Name, eastAsia = NameFarEast).
+    ' equal fonts (rFonts ascii and hAnsi = Name, eastAsia = NameFarEast, left out where empty).
     Friend Shared Sub Save(path As String, chars As List(Of WdChar))
         Dim text As New String(chars.Select(Function(c) c.C).ToArray())
         If IO.Path.GetExtension(path).ToLowerInvariant() = ".txt" Then
@@ -57,7 +57,7 @@ Friend Class DocumentFile
             Do While j < chars.Count AndAlso chars(j).C <> vbCr AndAlso chars(j).Name = chars(i).Name AndAlso chars(j).NameFarEast = chars(i).NameFarEast
                 j = j + 1
             Loop
-            Dim fonts As New W.RunFonts With {.Ascii = chars(i).Name, .HighAnsi = chars(i).Name, .EastAsia = chars(i).NameFarEast}
+            Dim fonts As New W.RunFonts With {.Ascii = Font(chars(i).Name), .HighAnsi = Font(chars(i).Name), .EastAsia = Font(chars(i).NameFarEast)}
             para.Append(New W.Run(New W.RunProperties(fonts), New W.Text(text.Substring(i, j - i)) With {.Space = DocumentFormat.OpenXml.SpaceProcessingModeValues.Preserve}))
             i = j
         Loop
@@ -66,6 +66,10 @@ Friend Class DocumentFile
             pkg.AddMainDocumentPart().Document = New W.Document(body)
         End Using
     End Sub
+
+    Private Shared Function Font(name As String) As DocumentFormat.OpenXml.StringValue
+        Return If(name = "", Nothing, New DocumentFormat.OpenXml.StringValue(name))
+    End Function
 End Class
 
 ' The document's window: its name as title and its text in a read-only box, one position a character.
@@ -79,6 +83,7 @@ Friend Class DocumentWindow
     Friend Sub New(doc As Document)
         mDoc = doc
         Size = New Drawing.Size(480, 360)
+        StartPosition = FormStartPosition.CenterScreen
         Controls.Add(mBox)
         AddHandler mBox.MouseUp, Sub() TakeSelection()
         AddHandler mBox.KeyUp, Sub() TakeSelection()
