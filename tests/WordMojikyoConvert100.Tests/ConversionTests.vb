@@ -34,9 +34,9 @@ Public Class ConversionTests
 
     <Fact>
     Public Sub CharToNumberWholeStoryWritesNotationsInTheNumberFont()
-        Dim f As Form1 = Open(MakeDocx("a", "", "亜", M101, "A", M101, "亜", M102, "b", ""))
+        Dim f As Form1 = Open(MakeDocx("a", "", "亜", M101, "A", M101, "院亜", M102))
         Click(f, "btMojikyoCharToNum")
-        Assert.Equal("[/]a[Century/" & M101 & "]&M000001;[" & M101 & "/" & M101 & "]A[Century/" & M102 & "]&M005641;[/]b" & vbCr, Describe(f))
+        Assert.Equal("[/]a[Century/" & M101 & "]&M000001;[" & M101 & "/" & M101 & "]A[Century/" & M102 & "]&M005735;&M005641;[/]" & vbCr, Describe(f))
         App(f).Quit()
         f.Close()
     End Sub
