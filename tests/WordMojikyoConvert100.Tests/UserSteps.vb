@@ -15,7 +15,9 @@ Friend Module UserSteps
         Messages.Clear()
         Answers.Clear()
         Dim f As New Form1()
+        Ticker.Start()
         f.Show()
+        Ticker.Stop()
         Return f
     End Function
 
