@@ -42,7 +42,7 @@ Public Class Application
     Public WriteOnly Property Visible As Boolean
         Set(value As Boolean)
             IsVisible = value
-            If value Then mDocuments.Items.ForEach(Sub(d) d.ShowWindow())
+            If value Then Activate()
         End Set
     End Property
 
@@ -52,6 +52,7 @@ Public Class Application
         Next
     End Sub
 
+    ' Shows each document's window with its current text and the selection.
     Public Sub Activate()
         mDocuments.Items.ForEach(Sub(d) d.ShowWindow())
     End Sub
