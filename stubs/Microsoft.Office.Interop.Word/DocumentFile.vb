@@ -10,7 +10,7 @@ Friend Class DocumentFile
         Select Case IO.Path.GetExtension(path).ToLowerInvariant()
             Case ".txt"
                 For Each line As String In IO.File.ReadAllLines(path, Text.Encoding.UTF8)
-                    Add(chars, line & vbCr, "", "")
+                    chars.AddRange(WdChar.Run(line & vbCr, "", ""))
                 Next
             Case ".docx", ".docm", ".dotm"
                 Using pkg As DocumentFormat.OpenXml.Packaging.WordprocessingDocument = DocumentFormat.OpenXml.Packaging.WordprocessingDocument.Open(path, False)
@@ -19,21 +19,17 @@ Friend Class DocumentFile
                             Dim f As W.RunFonts = If(r.RunProperties Is Nothing, Nothing, r.RunProperties.RunFonts)
                             Dim name As String = If(f Is Nothing OrElse f.Ascii Is Nothing, "", f.Ascii.Value)
                             Dim farEast As String = If(f Is Nothing OrElse f.EastAsia Is Nothing, "", f.EastAsia.Value)
-                            Add(chars, String.Concat(r.Elements(Of W.Text)().Select(Function(t) t.Text)), name, farEast)
+                            chars.AddRange(WdChar.Run(String.Concat(r.Elements(Of W.Text)().Select(Function(t) t.Text)), name, farEast))
                         Next
-                        Add(chars, vbCr, "", "")
+                        chars.AddRange(WdChar.Run(vbCr, "", ""))
                     Next
                 End Using
             Case Else
                 Throw New NotSupportedException("この形式の文書は開けません（" & IO.Path.GetFileName(path) & "）。.txt と .docx、.docm、.dotm を開けます。")
         End Select
-        If chars.Count = 0 Then Add(chars, vbCr, "", "")
+        If chars.Count = 0 Then chars.AddRange(WdChar.Run(vbCr, "", ""))
         Return chars
     End Function
-
-    Private Shared Sub Add(chars As List(Of WdChar), text As String, name As String, farEast As String)
-        chars.AddRange(text.Select(Function(c) New WdChar With {.C = c, .Name = name, .NameFarEast = farEast}))
-    End Sub
 
     ' .txt: the text, one line a paragraph; any other name: a .docx package, one run per stretch of
     ' equal fonts (rFonts ascii and hAnsi = Name, eastAsia = NameFarEast, left out where empty).

@@ -142,7 +142,7 @@ Public Class Document
         Dim s As Integer = r.Start, e As Integer = r.End
         Dim model As WdChar = Chars(Math.Min(s, Chars.Count - 1))
         Chars.RemoveRange(s, e - s)
-        Chars.InsertRange(s, text.Select(Function(c) New WdChar With {.C = c, .Name = model.Name, .NameFarEast = model.NameFarEast}))
+        Chars.InsertRange(s, WdChar.Run(text, model.Name, model.NameFarEast))
         Dim delta As Integer = text.Length - (e - s)
         For i As Integer = mRanges.Count - 1 To 0 Step -1
             Dim o As Range = Nothing
@@ -168,6 +168,11 @@ Friend Class WdChar
     Public C As Char
     Public Name As String
     Public NameFarEast As String
+
+    ' The characters of text, each with these fonts.
+    Friend Shared Function Run(text As String, name As String, nameFarEast As String) As IEnumerable(Of WdChar)
+        Return text.Select(Function(c) New WdChar With {.C = c, .Name = name, .NameFarEast = nameFarEast})
+    End Function
 End Class
 
 Public Class Range
