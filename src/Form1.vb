@@ -259,7 +259,7 @@ Public Class Form1
         '
         Try
             If wdApp IsNot Nothing Then
-                wdDoc.SaveAs2("C:\Users\sydevex\Documents\VS_2013\HanyoDenshi\WordMojikyoConvert_100\data\MyWP.docx")
+                wdDoc.SaveAs2(System.IO.Path.Combine(System.IO.Path.GetDirectoryName(strFileName), "MyWP.docx"))
                 wdApp.Quit()    'Word終了
                 wdApp = Nothing
                 btWordOpenFileDialog.Enabled = True     '開く
@@ -645,7 +645,7 @@ Public Class Form1
             sdlg.InitialDirectory = System.IO.Path.GetDirectoryName(strFileName)
             MessageBox.Show(sdlg.InitialDirectory)
             sdlg.Filter =
-                "Wordファイル(*.docx;*.docm;*.doc;*.dotm;*.txt;*.odt)|*.docx;*.docm;*.dotm;*.txt;*.odt|すべてのファイル(*.*)|*.*"
+                "Wordファイル(*.docx;*.docm;*.doc;*.dotm;*.txt;*.odt)|*.docx;*.docm;*.doc;*.dotm;*.txt;*.odt|すべてのファイル(*.*)|*.*"
             ' FilterIndex is one-based, so 2 selects the all-files entry.
             sdlg.FilterIndex = 2
             sdlg.Title = "保存先のファイルを選択してください"
@@ -668,7 +668,7 @@ Public Class Form1
             With SaveFileDialog1
                 .FileName = wdDoc.Name
                 .InitialDirectory = System.IO.Path.GetDirectoryName(strFileName)
-                .Filter = "Wordファイル(*.docx;*.docm;*.doc;*.dotm;*.txt;*.odt)|*.docx;*.docm;*.dotm;*.txt;*.odt|すべてのファイル(*.*)|*.*"
+                .Filter = "Wordファイル(*.docx;*.docm;*.doc;*.dotm;*.txt;*.odt)|*.docx;*.docm;*.doc;*.dotm;*.txt;*.odt|すべてのファイル(*.*)|*.*"
                 .FilterIndex = 2
                 .Title = "名前を付けて保存"
                 .RestoreDirectory = True            '前回開いたディレクトリを再表示する

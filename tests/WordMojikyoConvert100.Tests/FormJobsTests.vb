@@ -98,7 +98,7 @@ Public Class FormJobsTests
     Public Sub OffScreenSaveButtonsWriteTheDocument()
         Dim source As String = TempFile("s.txt", "&M000001;")
         Dim one As String = TempFile("one.docx"), two As String = TempFile("two.docx")
-        Dim fixedPath As String = "C:\Users\sydevex\Documents\VS_2013\HanyoDenshi\WordMojikyoConvert_100\data\MyWP.docx"
+        Dim saveAsPath As String = IO.Path.Combine(IO.Path.GetDirectoryName(source), "MyWP.docx")
         Dim f As Form1 = Open(source)
         Click(f, "btMojikyoNumToChar")
         Click(f, "btWordSave", DialogResult.OK)
@@ -108,12 +108,12 @@ Public Class FormJobsTests
                       ":" & IO.Path.GetDirectoryName(source), ":" & two}, Messages)
         Click(f, "btWordCloseSaveAs")
         Assert.Null(App(f))
-        For Each saved As String In {one, two, fixedPath}
+        For Each saved As String In {one, two, saveAsPath}
             Using pkg = DocumentFormat.OpenXml.Packaging.WordprocessingDocument.Open(saved, False)
                 Assert.Equal("亜", pkg.MainDocumentPart.Document.Body.InnerText)
             End Using
         Next
-        IO.File.Delete(fixedPath)
+        IO.File.Delete(saveAsPath)
         f.Close()
     End Sub
 
