@@ -390,7 +390,7 @@ Public Class Form1
         Try
             Dim myMojikyo As Mojikyo
             Dim intCharCount, intCount, intIndex, intIndex1 As Integer
-            Dim string3, strFontName As String
+            Dim strChar, strFontName As String
             With wdApp.Selection
                 .HomeKey() 'まず全体選択
                 .WholeStory()
@@ -402,16 +402,16 @@ Public Class Form1
                 intIndex1 = 0
                 For intIndex = 0 To intCharCount - 1
                     ' Characters is one-based, hence the + 1 on every index.
-                    string3 = .Characters(intIndex1 + 1).Text           '抜き取る
+                    strChar = .Characters(intIndex1 + 1).Text           '抜き取る
                     strFontName = .Characters(intIndex1 + 1).Font.Name  '抜き取る
                     If strFontName.IndexOf("Mojikyo M") = 0 Then        '文字鏡フォント
                         ' A Mojikyo-font character for which F_CharNumber gives an empty string is
                         ' left as it is and counted as one character.
-                        If myMojikyo.F_CharNumber(strFontName, string3) <> "" Then
+                        If myMojikyo.F_CharNumber(strFontName, strChar) <> "" Then
                             ' The font is switched before the text is replaced, so the inserted
                             ' notation carries NumberFontName rather than the Mojikyo family.
                             .Characters(intIndex1 + 1).Font.Name = NumberFontName
-                            .Characters(intIndex1 + 1).Text = "&M" & myMojikyo.F_CharNumber(strFontName, string3) & ";"
+                            .Characters(intIndex1 + 1).Text = "&M" & myMojikyo.F_CharNumber(strFontName, strChar) & ";"
                             intCount = intCount + 9
                             ' The glyph has become a nine-character notation, so eight extra
                             ' positions are skipped here, plus one below, to step past the
@@ -513,19 +513,19 @@ Public Class Form1
         Try
             Dim myMojikyo As Mojikyo
             Dim intCharCount, intCount, intIndex, intIndex1 As Integer
-            Dim string3, strFontName As String
+            Dim strChar, strFontName As String
             myMojikyo = New Mojikyo()
             With wdApp.Selection.Range
                 intCharCount = .Characters.Count
                 intCount = 0
                 intIndex1 = 0
                 For intIndex = 0 To intCharCount - 1
-                    string3 = .Characters(intIndex1 + 1).Text
+                    strChar = .Characters(intIndex1 + 1).Text
                     strFontName = .Characters(intIndex1 + 1).Font.Name
                     If strFontName.IndexOf("Mojikyo M") = 0 Then
-                        If myMojikyo.F_CharNumber(strFontName, string3) <> "" Then
+                        If myMojikyo.F_CharNumber(strFontName, strChar) <> "" Then
                             .Characters(intIndex1 + 1).Font.Name = NumberFontName
-                            .Characters(intIndex1 + 1).Text = "&M" & myMojikyo.F_CharNumber(strFontName, string3) & ";"
+                            .Characters(intIndex1 + 1).Text = "&M" & myMojikyo.F_CharNumber(strFontName, strChar) & ";"
                             intCount = intCount + 9
                             intIndex1 = intIndex1 + 8
                         Else
