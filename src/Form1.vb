@@ -54,7 +54,7 @@ Public Class Form1
                 ' element: two matching families give three elements. The lookup loops below stop
                 ' one short of the end to skip it. If no family matched, MojikyoFont stays Nothing
                 ' and each conversion ends in its own error handler.
-                MojikyoFont = strMojikyoFonts.Split(Convert.ToChar(","))
+                MojikyoFont = strMojikyoFonts.Split(","c)
             Else
                 MessageBox.Show("文字鏡フォントがありません。" & vbCrLf &
                                 "このアプリケーションには、文字鏡フォントが必要です。",
@@ -664,7 +664,6 @@ Public Class Form1
 
     Private Sub btWordSaveFileDialog1_Click(sender As Object, e As EventArgs) Handles btWordSaveFileDialog1.Click
         Try
-            Dim sdlg As New System.Windows.Forms.SaveFileDialog()
             With SaveFileDialog1
                 .FileName = wdDoc.Name
                 .InitialDirectory = System.IO.Path.GetDirectoryName(strFileName)
